@@ -56,10 +56,9 @@ Public Class Form1
 			For Each Filename In files
 				' Uppercasing makes the extension test ignore case, so "photo.jpg" matches ".JPG".
 				' Only .GIF, .JPG and .BMP load, so a ".jpeg" file is skipped.
-				Filename = UCase(Filename)
-				If (Filename.EndsWith(".GIF") _
-				  Or Filename.EndsWith(".JPG") _
-				  Or Filename.EndsWith(".BMP")) Then
+				If (UCase(Filename).EndsWith(".GIF") _
+				  Or UCase(Filename).EndsWith(".JPG") _
+				  Or UCase(Filename).EndsWith(".BMP")) Then
 					PictureBox1.Image = New Bitmap(Filename)
 				End If
         ' This runs for every dropped file, matched or not. With several images each one shows for
@@ -172,8 +171,7 @@ Public Class Form1
 			files = CType(e.Data.GetData(DataFormats.FileDrop), String())
 			If files.Length > 0 Then
         ' Only the first dropped file is checked, and it plays only if it ends in ".WMV".
-        files(0) = UCase(files(0))
-				If files(0).EndsWith(".WMV") Then
+				If UCase(files(0)).EndsWith(".WMV") Then
 					MediaPlayer1.URL = files(0)
         End If
 			End If

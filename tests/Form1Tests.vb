@@ -125,4 +125,40 @@ Public Class Form1Tests
 		Dim files As New DataObject(DataFormats.FileDrop, New String() {"a.bmp", "b.bmp"})
 		Assert.Equal(DragDropEffects.None, Drag(box, "OnDragEnter", files, Button))
 	End Sub
+
+	<Fact>
+	Public Sub ImageFilesDropOntoPictureBox1UnderTheirOwnNames()
+		Dim box As PictureBox = CType(Find("PictureBox1"), PictureBox)
+		Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "drop" & Guid.NewGuid().ToString("N"))).FullName
+		Dim jpg As String = Path.Combine(folder, "photo.jpg")
+		Dim txt As String = Path.Combine(folder, "notes.txt")
+		Dim gif As String = Path.Combine(folder, "anim.gif")
+		Dim jpeg As String = Path.Combine(folder, "other.jpeg")
+		Call New Bitmap(3, 2).Save(jpg, Imaging.ImageFormat.Jpeg)
+		File.WriteAllText(txt, "not an image")
+		Call New Bitmap(7, 5).Save(gif, Imaging.ImageFormat.Gif)
+		Call New Bitmap(9, 9).Save(jpeg, Imaging.ImageFormat.Jpeg)
+
+		Dim files As New DataObject(DataFormats.FileDrop, New String() {jpg, txt, gif})
+		Assert.Equal(DragDropEffects.All, Drag(box, "OnDragEnter", files, Button))
+		Drag(box, "OnDragDrop", files, 0)
+		Assert.Equal(New Size(7, 5), box.Image.Size)
+		Drag(box, "OnDragDrop", New DataObject(DataFormats.FileDrop, New String() {jpeg}), 0)
+		Assert.Equal(New Size(7, 5), box.Image.Size)
+		Directory.Delete(folder, True)
+	End Sub
+
+	<Fact>
+	Public Sub WmvFileDropsOntoMediaPlayer1UnderItsOwnName()
+		Dim player As MediaPlayer = CType(Find("MediaPlayer1"), MediaPlayer)
+		Dim clip As String = Path.Combine(Path.GetTempPath(), "clip.wmv")
+		Dim files As New DataObject(DataFormats.FileDrop, New String() {clip, "other.avi"})
+		Assert.Equal(DragDropEffects.Move, Drag(player, "OnDragEnter", files, Button))
+		Assert.Equal(DragDropEffects.Copy, Drag(player, "OnDragEnter", files, Button Or Ctrl))
+		Drag(player, "OnDragDrop", files, 0)
+		Assert.Equal(clip, player.URL)
+		Drag(player, "OnDragDrop", New DataObject(DataFormats.FileDrop, New String() {"other.avi", "clip2.wmv"}), 0)
+		Assert.Equal(clip, player.URL)
+		Assert.Equal(DragDropEffects.None, Drag(player, "OnDragEnter", New DataObject(DataFormats.Text, "clip.wmv"), Button))
+	End Sub
 End Class
