@@ -56,9 +56,10 @@ Public Class Form1
 			For Each Filename In files
 				' Uppercasing makes the extension test ignore case, so "photo.jpg" matches ".JPG".
 				' Only .GIF, .JPG and .BMP load, so a ".jpeg" file is skipped.
-				If (UCase(Filename).EndsWith(".GIF") _
-				  Or UCase(Filename).EndsWith(".JPG") _
-				  Or UCase(Filename).EndsWith(".BMP")) Then
+				Dim UpperName As String = UCase(Filename)
+				If (UpperName.EndsWith(".GIF") _
+				  Or UpperName.EndsWith(".JPG") _
+				  Or UpperName.EndsWith(".BMP")) Then
 					PictureBox1.Image = New Bitmap(Filename)
 				End If
         ' This runs for every dropped file, matched or not. With several images each one shows for
