@@ -79,7 +79,9 @@ Public Class Form1
 		'See what formats the object we are dragging contains.
 		Dim formats() As String = e.Data.GetFormats
 		'This is the basic are we interested in these formats check.
-		If e.Data.GetDataPresent(DataFormats.Bitmap) Then
+		'PictureBox1 refuses its own image, so that a click, which drops it where it lies, does
+		'not move it away.
+		If e.Data.GetDataPresent(DataFormats.Bitmap) AndAlso e.Data.GetData(DataFormats.Bitmap) IsNot PictureBox1.Image Then
 			'Change drag effects depending on whether the CTRL key is pressed.
 			If (e.KeyState And CtrlMask) = CtrlMask Then
 				e.Effect = DragDropEffects.Copy
@@ -116,17 +118,14 @@ Public Class Form1
 			'UI person would give some feedback that nothing was being dragged.
 		End If
 		'Begin drag operations
-		PictureBox1.DoDragDrop(PictureBox1.Image, DragDropEffects.Copy Or DragDropEffects.Move)
+		'Only a drop that the target takes as a move clears PictureBox1; with Ctrl held the
+		'targets copy, and a drop that nothing takes leaves the image.
+		If PictureBox1.DoDragDrop(PictureBox1.Image, DragDropEffects.Copy Or DragDropEffects.Move) = DragDropEffects.Move Then
+			PictureBox1.Image = Nothing
+		End If
 	End Sub
 	Private Sub PictureBox1_QueryContinueDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.QueryContinueDragEventArgs) Handles PictureBox1.QueryContinueDrag
 		System.Console.WriteLine(e.Action.ToString)
-    If (e.Action = DragAction.Drop) Then
-      ' The move is carried out here on the source side. Releasing without Ctrl clears
-      ' PictureBox1's image, and holding Ctrl at release keeps it, which makes the drop a copy.
-      If (e.KeyState And Form1.CtrlMask) <> Form1.CtrlMask Then
-        PictureBox1.Image = Nothing
-      End If
-    End If
 	End Sub
 	'End PictureBox1
 

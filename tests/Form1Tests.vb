@@ -95,18 +95,41 @@ Public Class Form1Tests
 		Assert.Equal(BorderStyle.FixedSingle, box.BorderStyle)
 	End Sub
 
+	' Mono's drag loop carries no Bitmap to a Windows Forms target, so while PictureBox1's
+	' DoDragDrop runs, it drops the image on the target as Windows would: the target's DragEnter,
+	' the release (QueryContinueDrag, then DragDrop where the target took it), and Mono's loop
+	' ends with the target's effect.
+	Private Sub DragOutOfPictureBox1(ByVal target As Control, ByVal keyState As Integer)
+		Dim box As Control = Find("PictureBox1")
+		box.BeginInvoke(Sub()
+			Dim e As New DragEventArgs(New DataObject(DataFormats.Bitmap, CType(box, PictureBox).Image), keyState Or Button, 0, 0, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
+			Raise(target, "OnDragEnter", e)
+			Raise(box, "OnQueryContinueDrag", New QueryContinueDragEventArgs(keyState, False, DragAction.Drop))
+			If e.Effect <> DragDropEffects.None Then Raise(target, "OnDragDrop", e)
+			Dim dnd As Object = Type.GetType("System.Windows.Forms.XplatUIX11, System.Windows.Forms").GetField("Dnd", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+			dnd.GetType().GetField("drag_event", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dnd, e)
+			dnd.GetType().GetField("dropped", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dnd, True)
+			dnd.GetType().GetField("tracking", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dnd, False)
+		End Sub)
+		Raise(box, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+	End Sub
+
 	<Fact>
 	Public Sub PictureBox1ImageIsMovedOutUnlessCtrlIsHeld()
 		Dim box As PictureBox = CType(Find("PictureBox1"), PictureBox)
 		' A press on the empty picture starts no drag: DoDragDrop would throw on Nothing.
 		Raise(box, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
 
-		box.Image = New Bitmap(4, 4)
-		Raise(box, "OnQueryContinueDrag", New QueryContinueDragEventArgs(Button, False, DragAction.Continue))
-		Assert.NotNull(box.Image)
-		Raise(box, "OnQueryContinueDrag", New QueryContinueDragEventArgs(Ctrl, False, DragAction.Drop))
-		Assert.NotNull(box.Image)
-		Raise(box, "OnQueryContinueDrag", New QueryContinueDragEventArgs(0, False, DragAction.Drop))
+		Dim image As New Bitmap(4, 4)
+		box.Image = image
+		' A click drops the image where it lies, and a drop that no target takes leaves it too.
+		DragOutOfPictureBox1(box, 0)
+		DragOutOfPictureBox1(Find("TextBox1"), 0)
+		Assert.Same(image, box.Image)
+		DragOutOfPictureBox1(Find("PictureBox2"), Ctrl)
+		Assert.Same(image, box.Image)
+		Assert.Same(image, CType(Find("PictureBox2"), PictureBox).Image)
+		DragOutOfPictureBox1(Find("PictureBox2"), 0)
 		Assert.Null(box.Image)
 	End Sub
 
