@@ -77,7 +77,6 @@ Public Class Form1
 
 	Private Sub PictureBox1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PictureBox1.DragEnter
 		'See what formats the object we are dragging contains.
-		Dim formats() As String = e.Data.GetFormats
 		'This is the basic are we interested in these formats check.
 		'PictureBox1 refuses its own image, so that a click, which drops it where it lies, does
 		'not move it away.
